@@ -47,7 +47,7 @@ Public Class CTemplateConverter
             Return ""
         End If
         ' The converter's output is returned as is, and exceptions from it are not caught here.
-        Dim result As String = m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.PPC_TO_X86)
+        Dim result As String = m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.PPCtoX86)
         Return result
     End Function
 
@@ -68,7 +68,7 @@ Public Class CTemplateConverter
         If source Is Nothing OrElse "".Equals(source.Trim()) Then
             Return ""
         End If
-        Dim result As String = m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.X86_TO_PPC)
+        Dim result As String = m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.X86toPPC)
         Return result
     End Function
 

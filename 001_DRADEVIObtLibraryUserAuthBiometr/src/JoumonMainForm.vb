@@ -219,7 +219,7 @@ Public Class JoumonMainForm
 
         ' The LED and beep calls also confirm the device responds; any failure shows the same
         ' connection error.
-        If m_Joumon.SetLED(LEDColorEnum.led_red Or LEDColorEnum.led_yellow, LEDOnOffEnum.led_onoff) = False Then
+        If m_Joumon.SetLED(LEDColorEnum.Orange, LEDOnOffEnum.FLASHING) = False Then
             MessageBox.Show(CResourceUtility.GetResource("ITEM_STATUS_NG_CONNECT_DEVICE"), MESSAGE_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If
@@ -267,7 +267,7 @@ Public Class JoumonMainForm
             If m_Joumon.OpenDevice = False Then
                 Return False
             End If
-            m_Joumon.SecurityLevel = SecurityLevelEnum.level_middle
+            m_Joumon.SecurityLevel = SecurityLevelEnum.MIDDLE_LEVEL
 
             ' Every stored template is loaded for the duplicate check. If one is refused, init
             ' fails, m_bolInitDevice stays False and the next capture retries the whole setup.
@@ -396,6 +396,68 @@ Public Class JoumonMainForm
     Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         m_bolInitDevice = False
         initForCaptureStart()
+    End Sub
+
+    ''' <summary>
+    ''' Takes the enrollment captures one row at a time. A failed capture enables Clear and returns,
+    ''' so that pressing Start again goes on from the same capture.
+    ''' </summary>
+    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If prepareCapture() = False Then
+            Exit Sub
+        End If
+
+        While m_CaptureCount < CAPTURE_COUNT
+            updateResultMessage(m_CaptureCount, CResourceUtility.GetResource("ITEM_STATUS_IN_CAPTURE"))
+            ' Capture blocks until a finger is read, so the prompt is drawn first.
+            ResultDataGridView.Refresh()
+            If m_Joumon.Capture(CAPTURE_TIMEOUT) <> CaptureStatusEnum.Success Then
+                updateResultMessage(m_CaptureCount, CResourceUtility.GetResource("ITEM_STATUS_NG_START_CAPTURE"))
+                ClearButton.Enabled = True
+                Exit Sub
+            End If
+            If m_Joumon.CreateTemplate() = False Then
+                updateResultMessage(m_CaptureCount, CResourceUtility.GetResource("ITEM_STATUS_RESTART"))
+                ClearButton.Enabled = True
+                Exit Sub
+            End If
+            updateResultMessage(m_CaptureCount, CResourceUtility.GetResource("ITEM_STATUS_OK"))
+            m_CaptureCount += 1
+            If m_CaptureCount < CAPTURE_COUNT Then
+                updateResultMessage(m_CaptureCount, CResourceUtility.GetResource("ITEM_STATUS_START2"))
+            End If
+        End While
+
+        captureFinish()
+        ClearButton.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' The verification test on row 3: the test capture must match the verify list that
+    ''' captureFinish filled, and VerifyMatchB against the new template grades it (2 is a close match).
+    ''' </summary>
+    Private Sub RunTestButton_Acs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        updateResultMessage(3, CResourceUtility.GetResource("ITEM_STATUS_IN_CAPTURE"))
+        ResultDataGridView.Refresh()
+        If m_Joumon.Capture(CAPTURE_TIMEOUT) <> CaptureStatusEnum.Success OrElse m_Joumon.CreateTemplateForTest() = False Then
+            updateResultMessage(3, CResourceUtility.GetResource("ITEM_STATUS_TEST_FAIL"))
+            Exit Sub
+        End If
+
+        If m_Joumon.VerifyMatchN() = False Then
+            updateResultMessage(3, CResourceUtility.GetResource("ITEM_STATUS_VERIFY_NOTGOOD"), VERIFY_RESULT_NG)
+            Exit Sub
+        End If
+
+        Dim result As Integer = 0
+        m_Joumon.VerifyMatchB(m_AuthData("UserTemplate"), result)
+        If result = 2 Then
+            updateResultMessage(3, CResourceUtility.GetResource("ITEM_STATUS_VERIFY_VERYGOOD"), VERIFY_RESULT_OK1)
+        Else
+            updateResultMessage(3, CResourceUtility.GetResource("ITEM_STATUS_VERIFY_GOOD"), VERIFY_RESULT_WARNING)
+        End If
+        btnOK.Enabled = True
+        RunTestButton_Acs.Enabled = False
     End Sub
 
 End Class

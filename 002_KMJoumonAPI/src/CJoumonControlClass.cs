@@ -102,4 +102,14 @@ public class CJoumonControlClass : IJoumonControl, CJoumonControl, _IJoumonContr
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(25)]
     public virtual extern bool CreateTemplateForTest();
+    [System.Runtime.InteropServices.DispId(2)]
+    public virtual extern SecurityLevelEnum SecurityLevel
+    {
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        get;
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        set;
+    }
+
+    public virtual extern event _IJoumonControlEvents_OnCaptureEventHandler OnCapture;
 }

@@ -120,4 +120,13 @@ public interface IJoumonControl
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(25)]
     bool CreateTemplateForTest();
+
+    [System.Runtime.InteropServices.DispId(2)]
+    SecurityLevelEnum SecurityLevel
+    {
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        get;
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        set;
+    }
 }
