@@ -29,6 +29,7 @@ int CoCreateInstance(const GUID *clsid, void *outer, unsigned int context, const
     void *stackdata;
     void *cookie;
     MonoImageOpenStatus status;
+    MonoAssemblyName *name;
     MonoAssembly *assembly;
     MonoMethodDesc *desc;
     MonoMethod *factory;
@@ -39,7 +40,9 @@ int CoCreateInstance(const GUID *clsid, void *outer, unsigned int context, const
         return REGDB_E_CLASSNOTREG;
 
     cookie = mono_threads_enter_gc_unsafe_region(&stackdata);
-    assembly = mono_assembly_load(mono_assembly_name_new("JoumonDevice"), NULL, &status);
+    name = mono_assembly_name_new("JoumonDevice");
+    assembly = mono_assembly_load(name, NULL, &status);
+    mono_assembly_name_free(name);
     if (assembly != NULL) {
         desc = mono_method_desc_new("JoumonDevice.JoumonReader:Create()", 1);
         factory = mono_method_desc_search_in_image(desc, mono_assembly_get_image(assembly));
