@@ -63,6 +63,7 @@ Public Class JoumonMainForm
 
         If Not (subkey Is Nothing) Then
             strValue = CType(subkey.GetValue("AU101_Test"), String)
+            subkey.Close()
         End If
         ' Only the exact value "Off" hides the test row and button; a missing key or subkey keeps
         ' the four-row layout.
@@ -177,8 +178,12 @@ Public Class JoumonMainForm
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         m_AuthData("Result") = True
         ' The new template is appended to the caller's list, so the caller sees it after the
-        ' dialog closes with OK.
+        ' dialog closes with OK. Without a list in the auth data, a new one is stored there.
         Dim l As Collections.Specialized.StringCollection = m_AuthData("TemplateList")
+        If l Is Nothing Then
+            l = New Collections.Specialized.StringCollection
+            m_AuthData("TemplateList") = l
+        End If
         l.Add(CStr(m_AuthData("UserTemplate")))
 
         Me.DialogResult = DialogResult.OK

@@ -101,6 +101,15 @@ Public Class PluginTests
         Dim templates As StringCollection = m_AuthData(CConst.DN_REGISTEREDTEMPLATELIST)
         Assert.Equal(New String() {m_AuthData(CConst.DN_USERTEMPLATE)}, templates.Cast(Of String)())
         Assert.Equal(DialogResult.OK, m_Form.DialogResult)
+
+        ' Opened without auth data in Tag, the dialog still closes with OK.
+        m_Form.Dispose()
+        m_Form = New JoumonMainForm
+        m_Form.Show()
+        Click("btnStart")
+        Click("RunTestButton_Acs")
+        Click("btnOK")
+        Assert.Equal(DialogResult.OK, m_Form.DialogResult)
     End Sub
 
     <Fact>
