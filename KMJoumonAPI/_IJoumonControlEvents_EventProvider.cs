@@ -41,12 +41,10 @@ internal sealed class _IJoumonControlEvents_EventProvider : _IJoumonControlEvent
     /// </summary>
     private void Init()
     {
-        System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint = null;
         // This identifies the outgoing interface whose connection point is requested from the
         // container.
-        System.Guid guid = new (new byte[] { 229, 220, 216, 88, 57, 238, 182, 78, 136, 30, 52, 144, 167, 49, 32, 131 });
-        m_ConnectionPointContainer.FindConnectionPoint(ref guid, out connectionPoint);
-        m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)connectionPoint;
+        System.Guid guid = typeof(_IJoumonControlEvents).GUID;
+        m_ConnectionPointContainer.FindConnectionPoint(ref guid, out m_ConnectionPoint);
         m_aEventSinkHelpers = new System.Collections.ArrayList();
     }
 
@@ -60,13 +58,11 @@ internal sealed class _IJoumonControlEvents_EventProvider : _IJoumonControlEvent
             if (m_ConnectionPoint is null)
                 Init();
             _IJoumonControlEvents_SinkHelper sinkHelper = new ();
-            int dwCookie = 0;
             // Advise comes before the list insert. If Advise throws, no sink without a cookie is
             // left in the list.
-            m_ConnectionPoint.Advise(sinkHelper, out dwCookie);
-            sinkHelper.m_dwCookie = dwCookie;
+            m_ConnectionPoint.Advise(sinkHelper, out sinkHelper.m_dwCookie);
             sinkHelper.m_OnCaptureDelegate = handler;
-            m_aEventSinkHelpers.Add((object)sinkHelper);
+            m_aEventSinkHelpers.Add(sinkHelper);
         }
         finally
         {
@@ -90,7 +86,7 @@ internal sealed class _IJoumonControlEvents_EventProvider : _IJoumonControlEvent
                         _IJoumonControlEvents_SinkHelper sinkHelper = (_IJoumonControlEvents_SinkHelper)m_aEventSinkHelpers[i];
                         // Handlers are compared by delegate equality, and only the first match is
                         // removed. A handler added twice needs two removes.
-                        if (sinkHelper.m_OnCaptureDelegate is not null && sinkHelper.m_OnCaptureDelegate.Equals((object)handler))
+                        if (sinkHelper.m_OnCaptureDelegate is not null && sinkHelper.m_OnCaptureDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -99,7 +95,7 @@ internal sealed class _IJoumonControlEvents_EventProvider : _IJoumonControlEvent
                             // next add calls Init again.
                             if (count <= 1)
                             {
-                                _ = System.Runtime.InteropServices.Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                             }
@@ -140,7 +136,7 @@ internal sealed class _IJoumonControlEvents_EventProvider : _IJoumonControlEvent
             {
                 foreach (_IJoumonControlEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
                     m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                _ = System.Runtime.InteropServices.Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
             }
@@ -154,6 +150,6 @@ internal sealed class _IJoumonControlEvents_EventProvider : _IJoumonControlEvent
     public void Dispose()
     {
         Finalize();
-        System.GC.SuppressFinalize((object)this);
+        System.GC.SuppressFinalize(this);
     }
 }
