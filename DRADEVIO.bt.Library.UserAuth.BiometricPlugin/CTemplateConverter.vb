@@ -47,8 +47,7 @@ Public Class CTemplateConverter
             Return ""
         End If
         ' The converter's output is returned as is, and exceptions from it are not caught here.
-        Dim result As String = m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.PPCtoX86)
-        Return result
+        Return m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.PPCtoX86)
     End Function
 
     ''' <summary>
@@ -68,8 +67,7 @@ Public Class CTemplateConverter
         If source Is Nothing OrElse "".Equals(source.Trim()) Then
             Return ""
         End If
-        Dim result As String = m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.X86toPPC)
-        Return result
+        Return m_Joumon.ConvertMfpStoredTemplate(source, KMJoumonAPI.ConvertDirectionEnum.X86toPPC)
     End Function
 
     ''' <summary>
