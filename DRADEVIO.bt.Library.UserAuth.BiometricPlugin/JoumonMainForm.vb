@@ -62,12 +62,12 @@ Public Class JoumonMainForm
         strValue = ""
 
         If Not (subkey Is Nothing) Then
-            strValue = CType(subkey.GetValue("AU101_Test"), String)
+            strValue = CType(subkey.GetValue(CConst.DN_REG_KEY_NAME), String)
             subkey.Close()
         End If
         ' Only the exact value "Off" hides the test row and button; a missing key or subkey keeps
         ' the four-row layout.
-        If strValue = "Off" Then
+        If strValue = CConst.DN_REG_KEY_VALUE Then
             initGridView_NoTest()
         Else
             initGridView()
@@ -163,28 +163,28 @@ Public Class JoumonMainForm
             Exit Sub
         End If
 
-        txtUserName.Text = Convert.ToString(m_AuthData("UserName"))
+        txtUserName.Text = Convert.ToString(m_AuthData(CConst.DN_USER))
 
         lblResultStatus.Text = CResourceUtility.GetResource("RESULT_STATUS_NOREGIST")
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
         ' Cancel leaves Result False, so the caller can tell the dialog was abandoned.
-        m_AuthData("Result") = False
+        m_AuthData(CConst.DN_RESULT) = False
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
-        m_AuthData("Result") = True
+        m_AuthData(CConst.DN_RESULT) = True
         ' The new template is appended to the caller's list, so the caller sees it after the
         ' dialog closes with OK. Without a list in the auth data, a new one is stored there.
-        Dim l As Collections.Specialized.StringCollection = m_AuthData("TemplateList")
+        Dim l As Collections.Specialized.StringCollection = m_AuthData(CConst.DN_REGISTEREDTEMPLATELIST)
         If l Is Nothing Then
             l = New Collections.Specialized.StringCollection
-            m_AuthData("TemplateList") = l
+            m_AuthData(CConst.DN_REGISTEREDTEMPLATELIST) = l
         End If
-        l.Add(CStr(m_AuthData("UserTemplate")))
+        l.Add(CStr(m_AuthData(CConst.DN_USERTEMPLATE)))
 
         Me.DialogResult = DialogResult.OK
         Me.Close()
@@ -276,8 +276,8 @@ Public Class JoumonMainForm
 
             ' Every stored template is loaded for the duplicate check. If one is refused, init
             ' fails, m_bolInitDevice stays False and the next capture retries the whole setup.
-            If m_AuthData.Contains("TemplateList") Then
-                Dim oTemplatelist As Object = m_AuthData("TemplateList")
+            If m_AuthData.Contains(CConst.DN_REGISTEREDTEMPLATELIST) Then
+                Dim oTemplatelist As Object = m_AuthData(CConst.DN_REGISTEREDTEMPLATELIST)
                 If oTemplatelist IsNot Nothing Then
                     Dim l As Collections.Specialized.StringCollection = oTemplatelist
                     For Each td As String In l
@@ -334,8 +334,8 @@ Public Class JoumonMainForm
             ' against the capture just taken.
             m_Joumon.AddStoredTemplateForVerify(regData)
 
-            m_AuthData("UserTemplate") = regData
-            m_AuthData("MatchingTemplate") = avData
+            m_AuthData(CConst.DN_USERTEMPLATE) = regData
+            m_AuthData(CConst.DN_MATCHINGTEMPLATE) = avData
 
             m_Joumon.Clear()
 
@@ -455,7 +455,7 @@ Public Class JoumonMainForm
         End If
 
         Dim result As Integer = 0
-        m_Joumon.VerifyMatchB(m_AuthData("UserTemplate"), result)
+        m_Joumon.VerifyMatchB(m_AuthData(CConst.DN_USERTEMPLATE), result)
         If result = 2 Then
             updateResultMessage(3, CResourceUtility.GetResource("ITEM_STATUS_VERIFY_VERYGOOD"), VERIFY_RESULT_OK1)
         Else
